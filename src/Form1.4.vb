@@ -226,10 +226,10 @@ Partial Public Class Form1
 
                                 myNearComp = myNearComp + ColDataTypes(Tbl1Nam, Tbl2Nam)
 
-                                ' The data comparison runs only when the column and data-type
-                                ' checks found no differences, so it never compares rows of tables
-                                ' with different layouts.
-                                If myNearComp = 0 Then
+                                ' The data comparison runs only when the Data option is checked and
+                                ' the column and data-type checks found no differences, so it never
+                                ' compares rows of tables with different layouts.
+                                If myNearComp = 0 And MainMenu1.MenuItems.Item(1).MenuItems.Item(6).Checked Then
                                     myNearComp = mDataCompare(Tables1.SelectedItem, Tables2.SelectedItem)
                                 End If
                                 q = Server1.Text + ".dbo." & Databases1.SelectedItem & "." & Tables1.SelectedItem & " and "
@@ -293,7 +293,9 @@ Partial Public Class Form1
                 Conn1 = "packet size=4096;User=" + User1.Text + ";Password=" + Password1.Text
                 Conn1 = Conn1 + ";data source=" + Server1.Text + ";initial catalog=master"
             End If
-            Return OpenConn1(Conn1)
+            ' A connection that opened with the entered settings is no longer changed.
+            connect1 = OpenConn1(Conn1)
+            If connect1 Then Changed1 = False
         End If
 
     End Function
@@ -357,7 +359,8 @@ Partial Public Class Form1
                 Conn2 = "packet size=4096;User=" + User2.Text + ";Password=" + Password2.Text
                 Conn2 = Conn2 + ";data source=" + Server2.Text + ";initial catalog=master"
             End If
-            Return OpenConn2(Conn2)
+            Connect2 = OpenConn2(Conn2)
+            If Connect2 Then Changed2 = False
         End If
 
     End Function

@@ -382,7 +382,7 @@ Partial Public Class Form1
             dr.Close()
             dr = Nothing
         ElseIf Not MainMenu1.MenuItems(1).MenuItems(10).Checked Then
-            DTS1.BackColor = SystemColors.InactiveCaptionText
+            DTS2.BackColor = SystemColors.InactiveCaptionText
         End If
     End Sub
 

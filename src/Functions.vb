@@ -157,17 +157,9 @@ Module Functions
         If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(4).Checked And Not hndl1.Funct1.SelectedIndex = -1 And Not hndl1.Funct2.SelectedIndex = -1 Then
             Dim Cmd11 As SqlClient.SqlCommand
             Cmd11 = hndl1.SqlConnection1.CreateCommand
-            ' USE changes the database for the whole session, so this and every later command on
-            ' SqlConnection1 runs in msdb until another USE runs on that connection.
-            st1 = "Use MSDB"
-            Cmd11.CommandText = (st1)
+            ' The lookup runs in the connection's current database, the one chosen on Database1,
+            ' where the triggers were listed.
             Dim reader As SqlClient.SqlDataReader
-            reader = Cmd11.ExecuteReader(CommandBehavior.SequentialAccess)
-            reader.Read()
-            ' The reader is closed before the command is reused, since a connection cannot run a
-            ' new command while a reader on it is open unless MARS is enabled.
-            reader.Close()
-            reader = Nothing
             st1 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'TR' and name = @name"
             Cmd11.CommandText = (st1)
             Cmd11.Parameters.AddWithValue("@name", Trig1Nam.ToString)
@@ -190,13 +182,6 @@ Module Functions
             reader = Nothing
             Dim Cmd12 As SqlClient.SqlCommand
             Cmd12 = hndl1.SqlConnection2.CreateCommand
-            st2 = "Use MSDB"
-            Cmd12.CommandText = (st2)
-
-            reader = Cmd12.ExecuteReader(CommandBehavior.SequentialAccess)
-            reader.Read()
-            reader.Close()
-            reader = Nothing
             st2 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'TR' and name = @name"
             Cmd12.CommandText = (st2)
             Cmd12.Parameters.AddWithValue("@name", Trig2Nam.ToString)
@@ -263,8 +248,8 @@ Module Functions
         Dim retval As Integer = 0
 
 
-        ' No USE is issued here, so the lookup runs in the connection's current database, which is
-        ' msdb once TrigCompare has run on SqlConnection1.
+        ' No USE is issued here, so the lookup runs in the connection's current database, the one
+        ' chosen on each Database tab.
         If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(2).Checked And Not hndl1.Views1.SelectedIndex = -1 And Not hndl1.Views2.SelectedIndex = -1 Then
             Dim Cmd11 As SqlClient.SqlCommand
             Cmd11 = hndl1.SqlConnection1.CreateCommand
@@ -413,7 +398,7 @@ Bye:    ViewCompare = retval
             End If
 
             'lets also search for a string if given one
-            If hndl1.CheckBox3.CheckState = CheckState.Checked Then
+            If hndl1.CheckBox3.CheckState = CheckState.Indeterminate Then
                 ' SrchStr1 is searched in the first procedure and SrchStr2 in the second, only
                 ' after both procedures were found.
                 loc1 = st1.IndexOf(hndl1.SrchStr1.Text)

@@ -1,0 +1,15 @@
+Imports WinDbComp
+
+Public Class StartTests
+    <Fact>
+    Public Sub SplashThenAboutTabThenConnectionTab()
+        OnUiThread(Sub()
+                       Dim f As Form1 = NewMainForm()
+                       Assert.DoesNotContain(Application.OpenForms.Cast(Of Form)(), Function(x) TypeOf x Is Form3)
+                       Assert.Equal(7, f.TabControl1.SelectedIndex)
+                       Pump(7000)
+                       Assert.Equal(0, f.TabControl1.SelectedIndex)
+                       f.Close()
+                   End Sub)
+    End Sub
+End Class
