@@ -315,8 +315,9 @@ Partial Public Class Form1
         If hndl1.SqlConnection1.State = ConnectionState.Open Then
             hndl1.SqlConnection1.Close()
         End If
-        hndl1.SqlConnection1.ConnectionString = conn
         Try
+            ' Inside the Try: a connection string that this platform refuses is an invalid user too.
+            hndl1.SqlConnection1.ConnectionString = conn
             hndl1.SqlConnection1.Open()
             ' The key is written only after Open succeeds, so only connection details that worked
             ' are saved. The server, user and integrated-security state are passed, but the
@@ -378,8 +379,8 @@ Partial Public Class Form1
         If hndl1.SqlConnection2.State = ConnectionState.Open Then
             hndl1.SqlConnection2.Close()
         End If
-        hndl1.SqlConnection2.ConnectionString = Conn2
         Try
+            hndl1.SqlConnection2.ConnectionString = Conn2
             hndl1.SqlConnection2.Open()
             If Changed2 Then
                 hndl1.CreateKey(hndl1.Server2.Text, hndl1.User2.Text, hndl1.Integrated2.CheckState.ToString, "Connection2")

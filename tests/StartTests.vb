@@ -4,7 +4,10 @@ Public Class StartTests
     <Fact>
     Public Sub SplashThenAboutTabThenConnectionTab()
         OnUiThread(Sub()
-                       Dim f As Form1 = NewMainForm()
+                       Functions.Up = 0
+                       Dim f As New Form1()
+                       f.Show()
+                       Pump(200)
                        Assert.DoesNotContain(Application.OpenForms.Cast(Of Form)(), Function(x) TypeOf x Is Form3)
                        Assert.Equal(7, f.TabControl1.SelectedIndex)
                        Pump(7000)

@@ -1,4 +1,5 @@
 Imports WinDbComp
+Imports System.Linq
 
 ''' <summary>
 ''' Runs the program's Form1 on a thread of its own, as Main runs it, against the SQL Server
@@ -32,19 +33,36 @@ Public Module Ui
         Throw New Exception("the SQL Server stand-in did not start")
     End Sub
 
-    ''' <summary>Runs body on a single-threaded apartment thread and rethrows what it threw.</summary>
+    Private ReadOnly work As New Concurrent.BlockingCollection(Of Action)
+    Private uiThread As Thread
+
+    ''' <summary>
+    ''' Runs body on the one single-threaded apartment thread that all forms of the tests live on,
+    ''' as the program's own UI thread, and rethrows what it threw.
+    ''' </summary>
     Public Sub OnUiThread(ByVal body As Action)
+        If uiThread Is Nothing Then
+            uiThread = New Thread(Sub()
+                                      For Each a As Action In work.GetConsumingEnumerable()
+                                          a()
+                                      Next
+                                  End Sub)
+            uiThread.IsBackground = True
+            uiThread.SetApartmentState(ApartmentState.STA)
+            uiThread.Start()
+        End If
         Dim failure As Exception = Nothing
-        Dim t As New Thread(Sub()
-                                Try
-                                    body()
-                                Catch ex As Exception
-                                    failure = ex
-                                End Try
-                            End Sub)
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        t.Join()
+        Dim done As New ManualResetEvent(False)
+        work.Add(Sub()
+                     Try
+                         body()
+                     Catch ex As Exception
+                         failure = ex
+                     Finally
+                         done.Set()
+                     End Try
+                 End Sub)
+        done.WaitOne()
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
@@ -56,13 +74,57 @@ Public Module Ui
         End While
     End Sub
 
-    ''' <summary>A new Form1 as Main makes it, shown, with the shared state a new process has.</summary>
+    ''' <summary>
+    ''' A new Form1 as Main makes it, shown, with the shared state a new process has, once its
+    ''' timer has moved it to the Connection tab.
+    ''' </summary>
     Public Function NewMainForm() As Form1
+        Functions.Up = 0
         Form1.saver.Clear()
         Form1.Tbl1Nam = "" : Form1.Tbl2Nam = "" : Form1.Conn1 = "" : Form1.Conn2 = ""
         Dim f As New Form1()
         f.Show()
-        Pump(200)
+        For i As Integer = 1 To 100
+            Pump(100)
+            If f.TabControl1.SelectedIndex = 0 Then Exit For
+        Next
         Return f
+    End Function
+End Module
+
+Public Module Dialogs
+    ''' <summary>
+    ''' Runs action while a timer reads each dialog that opens over the main window, as a user
+    ''' reads it (its title and message), and answers it with reply. Returns what was read.
+    ''' </summary>
+    Public Function Answering(ByVal action As Action, ByVal reply As Action(Of Form)) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim t As New Windows.Forms.Timer()
+        t.Interval = 200
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If Not TypeOf f Is Form1 AndAlso f.Visible AndAlso Not seen.Contains(f.Text & ": " & Message(f)) Then
+                                       seen.Add(f.Text & ": " & Message(f))
+                                       reply(f)
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        action()
+        Pump(300)
+        t.Stop()
+        t.Dispose()
+        Return seen
+    End Function
+
+    Public Function Answering(ByVal action As Action) As List(Of String)
+        Return Answering(action, Sub(f) f.Close())
+    End Function
+
+    ''' <summary>The text a message box shows; Mono's message box paints it from a field.</summary>
+    Public Function Message(ByVal f As Form) As String
+        Dim field As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If field Is Nothing Then Return ""
+        Return CStr(field.GetValue(f))
     End Function
 End Module
