@@ -429,6 +429,7 @@ Partial Public Class Form1
 
         If Tbl1Nam <> "" Then
             DataSet11.Tables.Remove(Tbl1Nam)
+            Tbl1Nam = ""
         End If
         Db1Nam = Databases1.SelectedItem
 
@@ -643,6 +644,7 @@ Partial Public Class Form1
 
         If Tbl2Nam <> "" Then
             DataSet11.Tables.Remove(Tbl2Nam)
+            Tbl2Nam = ""
         End If
 
         ' get Tables

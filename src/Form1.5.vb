@@ -27,9 +27,9 @@ Partial Public Class Form1
     End Enum
 
     Private Sub Tables1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tables1.SelectedIndexChanged
-        ' Data loads only while the grid shows no columns and the Tables entry (menu item 1, kept
-        ' in step with CheckBox2) is checked. And evaluates both sides.
-        If DataGrid1.VisibleColumnCount = 0 And MainMenu1.MenuItems(1).MenuItems(1).Checked Then
+        ' Data loads only while the Tables entry (menu item 1, kept in step with CheckBox2) is
+        ' checked; a table picked after another replaces it in the grid.
+        If MainMenu1.MenuItems(1).MenuItems(1).Checked Then
 
             'Build a query string, using the name of the item selected.
 
@@ -80,7 +80,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Tables2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tables2.SelectedIndexChanged
-        If DataGrid2.VisibleColumnCount = 0 And MainMenu1.MenuItems(1).MenuItems(1).Checked Then
+        If MainMenu1.MenuItems(1).MenuItems(1).Checked Then
             'Build a query string, using the name of the item selected.
 
             Dim strQuery As String
@@ -248,7 +248,7 @@ Partial Public Class Form1
             qstr = "Select name from sysJobs order by name"
 
             cmd.CommandText = qstr
-            dr = cmd.ExecuteReader(CommandBehavior.SingleRow)
+            dr = cmd.ExecuteReader()
 
             DTS1.BeginUpdate()
             ' Jobs and DTS packages share the DTS1 list, so a header line marks each section.
@@ -289,7 +289,7 @@ Partial Public Class Form1
             qstr = "Select name from sysJobs order by name"
 
             cmd.CommandText = qstr
-            dr = cmd.ExecuteReader(CommandBehavior.SingleRow)
+            dr = cmd.ExecuteReader()
 
             DTS2.BeginUpdate()
             DTS2.Items.Add(" --- Jobs ---")
@@ -328,7 +328,7 @@ Partial Public Class Form1
             qstr = "Select name from sysDTSPackages order by name"
 
             cmd.CommandText = qstr
-            dr = cmd.ExecuteReader(CommandBehavior.SingleRow)
+            dr = cmd.ExecuteReader()
 
             DTS1.BeginUpdate()
             ' Header for the DTS section of the shared DTS1 list; it is not counted in numDTS1.
@@ -368,7 +368,7 @@ Partial Public Class Form1
             qstr = "Select name from sysDTSPackages order by name"
 
             cmd.CommandText = qstr
-            dr = cmd.ExecuteReader(CommandBehavior.SingleRow)
+            dr = cmd.ExecuteReader()
 
             DTS2.BeginUpdate()
             DTS2.Items.Add(" --- DTS ---")

@@ -52,3 +52,54 @@ Public Class ConnectionTests
                    End Sub)
     End Sub
 End Class
+
+Public Class ServerInfoTests
+    Public Sub New()
+        StartStandIn()
+    End Sub
+
+    <Fact>
+    Public Sub VersionLinesOfBothServers()
+        OnUiThread(Sub()
+                       Dim f As Form1 = NewMainForm()
+                       ConnectionTests.Connect(f)
+                       f.TabControl1.SelectedIndex = 1
+                       Pump(200)
+                       Assert.Equal(3, f.ServInfo1.Items.Count)
+                       Assert.Equal(3, f.ServInfo2.Items.Count)
+                       Assert.Contains("stand-in", CStr(f.ServInfo1.Items(0)))
+                       Assert.Contains("SQLite", CStr(f.ServInfo2.Items(1)))
+                       f.Close()
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OptionBoxesAndMenuStayInStep()
+        OnUiThread(Sub()
+                       Dim f As Form1 = NewMainForm()
+                       ConnectionTests.Connect(f)
+                       f.TabControl1.SelectedIndex = 1
+                       f.CheckBox4.Checked = True
+                       Assert.True(f.Triggers.Checked)
+                       f.Triggers.PerformClick()
+                       Assert.False(f.CheckBox4.Checked)
+                       f.View1.PerformClick()
+                       Assert.True(f.Views.Checked)
+                       f.CheckBox6.Checked = False
+                       Assert.False(f.DataCmp.Checked)
+
+                       f.CheckBox3.CheckState = CheckState.Indeterminate
+                       Assert.True(f.SrchStr1.Visible And f.SrchStr2.Visible)
+                       Assert.True(f.SPs.Checked)
+                       f.SrchStr1.Text = "amount"
+                       f.CheckBox3.CheckState = CheckState.Unchecked
+                       Assert.False(f.SrchStr1.Visible Or f.SrchStr2.Visible)
+                       Assert.Equal("", f.SrchStr1.Text)
+
+                       Dim seen As List(Of String) = Answering(Sub() f.CheckBox1.Checked = True)
+                       Assert.Contains(seen, Function(s) s.Contains("Full database compare is under construction"))
+                       Assert.True(f.Databases.Checked)
+                       f.Close()
+                   End Sub)
+    End Sub
+End Class

@@ -54,11 +54,34 @@ Public Module Ui
         Dim failure As Exception = Nothing
         Dim done As New ManualResetEvent(False)
         work.Add(Sub()
+                     ' A dialog that the test does not answer within a few seconds is closed, and
+                     ' the test fails with what it showed.
+                     Dim unanswered As New List(Of String)
+                     Dim firstSeen As New Dictionary(Of Form, Date)
+                     Dim watchdog As New Windows.Forms.Timer()
+                     watchdog.Interval = 500
+                     AddHandler watchdog.Tick, Sub()
+                                                   For Each d As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                                       If TypeOf d Is Form1 OrElse Not d.Visible Then Continue For
+                                                       If Not firstSeen.ContainsKey(d) Then firstSeen(d) = Now
+                                                       If (Now - firstSeen(d)).TotalSeconds > 4 Then
+                                                           unanswered.Add(d.Text & ": " & Message(d))
+                                                           d.Close()
+                                                       End If
+                                                   Next
+                                               End Sub
+                     watchdog.Start()
                      Try
                          body()
+                         If unanswered.Count > 0 Then failure = New Exception("unanswered dialog: " & String.Join(" | ", unanswered))
                      Catch ex As Exception
                          failure = ex
                      Finally
+                         watchdog.Stop()
+                         watchdog.Dispose()
+                         For Each d As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                             d.Close()
+                         Next
                          done.Set()
                      End Try
                  End Sub)
