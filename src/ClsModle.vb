@@ -13,6 +13,8 @@ Public Class ClsModle
     Public Shared Sub fSave(ByVal fName As String, ByVal SelTab As Integer)
         Dim ofd As New OpenFileDialog
         ofd.FileName = fName
+        ' Saving names a file that need not exist yet.
+        ofd.CheckFileExists = False
         Dim dr As DialogResult
         ' SelTab 6 exports the comparison results list as text. Any other value saves the project.
         If SelTab <> 6 Then

@@ -528,7 +528,7 @@ Partial Public Class Form1
             SqlConnection2.Close()
         End If
 
-        ActiveForm.Close()
+        Me.Close()
         Me.Dispose(True)
     End Sub
 
@@ -831,7 +831,7 @@ Partial Public Class Form1
         If SqlConnection2.State = ConnectionState.Open Then
             SqlConnection2.Close()
         End If
-        ActiveForm.Close()
+        Me.Close()
         Me.Dispose(True)
     End Sub
 
