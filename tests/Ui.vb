@@ -1,6 +1,8 @@
 Imports WinDbComp
 Imports System.Linq
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs the program's Form1 on a thread of its own, as Main runs it, against the SQL Server
 ''' stand-in of stubs/ started once in this process with the sample.
