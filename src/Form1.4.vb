@@ -424,6 +424,7 @@ Partial Public Class Form1
         Label26.Show()
         Label27.Show()
 
+        DTS1.Items.Clear()
         Jobs1()
         DTSck1()
 
@@ -636,6 +637,7 @@ Partial Public Class Form1
         Views2.Show()
 
         ' get Job's, DTS's, SysInfo 2
+        DTS2.Items.Clear()
         Jobs2()
         ' Jobs, DTS packages and system information are loaded before the Use statement below,
         ' while the connection is still in its previous database.

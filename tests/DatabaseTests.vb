@@ -31,7 +31,8 @@ Public Class DatabaseTests
                        Assert.Equal("GetCustomers,GetOrders", Items(f.SP_s1))
                        Assert.Equal("trCustomersUpdate,trOrdersInsert", Items(f.Funct1))
                        Assert.Equal("CK_Orders_Amount,FK_Orders_Customers,PK_Customers,PK_Orders,UQ_Products_Name", Items(f.RI_s1))
-                       Assert.Equal(" --- DTS ---, --- Jobs ---,Export orders,Import customers,Nightly backup,Rebuild indexes", Items(f.DTS1))
+                       Dim jobsAndPackages As String = " --- DTS ---, --- Jobs ---,Export orders,Import customers,Nightly backup,Rebuild indexes"
+                       Assert.Equal(jobsAndPackages, Items(f.DTS1))
                        f.Tables1.SelectedItem = "Customers"
                        f.TabControl1.SelectedIndex = 3
                        f.Databases2.SelectedItem = "Sales2"
@@ -59,6 +60,12 @@ Public Class DatabaseTests
                        f.Databases1.SelectedItem = "Sales2"
                        f.Tables1.SelectedItem = "Customers"
                        Assert.Equal(3, f.DataSet11.Tables("Customersa").Rows.Count)
+                       ' Each pick lists the jobs and packages afresh, once.
+                       Assert.Equal(jobsAndPackages, Items(f.DTS1))
+                       f.TabControl1.SelectedIndex = 3
+                       f.Databases2.SelectedItem = "Sales1"
+                       f.Databases2.SelectedItem = "Sales2"
+                       Assert.Equal(jobsAndPackages, Items(f.DTS2))
                        f.Close()
                    End Sub)
     End Sub
