@@ -56,17 +56,18 @@ Public Class ClsModle
             ofd.ValidateNames = False
             dr = ofd.ShowDialog
             If dr = 1 Then
-                Form1.prjName = ofd.FileName
+                ' The results file has a name of its own; the project keeps prjName.
+                Dim txtName As String = ofd.FileName
 
 
                 Dim loc As Integer
 
-                loc = Form1.prjName.LastIndexOf(".")
-                If Form1.prjName.LastIndexOf(".") <> (Form1.prjName.Length - 4) Then
-                    Form1.prjName = Form1.prjName & ".Txt"
+                loc = txtName.LastIndexOf(".")
+                If txtName.LastIndexOf(".") <> (txtName.Length - 4) Then
+                    txtName = txtName & ".Txt"
                 End If
 
-                Microsoft.VisualBasic.FileSystem.FileOpen(1, Form1.prjName, OpenMode.Output, OpenAccess.Write)
+                Microsoft.VisualBasic.FileSystem.FileOpen(1, txtName, OpenMode.Output, OpenAccess.Write)
                 Dim i As Integer
                 For i = 0 To Functions.hndl1.Cmpr1.Items.Count - 1
                     Microsoft.VisualBasic.FileSystem.WriteLine(1, Functions.hndl1.Cmpr1.Items(i))

@@ -64,15 +64,26 @@ Partial Public Class Form1
                 If Not connect1() Then
                     Exit Sub
                 End If
-                ' The connection strings are recorded in saver only after a successful connect.
-                saver.Insert(0, "[Connection]")
-                saver.Insert(1, Conn1)
+                ' The connection strings are recorded in saver only after a successful connect. A
+                ' reconnect replaces them, so the saved entries after them keep their positions.
+                If saver.Count > 1 Then
+                    saver(1) = Conn1
+                Else
+                    saver.Insert(0, "[Connection]")
+                    saver.Insert(1, Conn1)
+                End If
             End If
             If (SqlConnection2.State <> ConnectionState.Open And Server2.Text <> "") Or Changed2 Then
                 If Not Connect2() Then
                     Exit Sub
                 End If
-                saver.Insert(2, Conn2)
+                If saver.Count > 2 Then
+                    saver(2) = Conn2
+                Else
+                    ' Side 1 connected without a record here; its entries go first.
+                    If saver.Count < 2 Then saver.InsertRange(0, {"[Connection]", Conn1})
+                    saver.Insert(2, Conn2)
+                End If
             End If
             Select Case i
                 Case 1 ' Selected System Objects
@@ -80,7 +91,10 @@ Partial Public Class Form1
                     ServInfo2.Items.Clear()
                     SysInfo1()
                     SysInfo2()
+                    ' The table names go with their tables, so no later Remove asks for them.
                     DataSet11.Tables.Clear()
+                    Tbl1Nam = ""
+                    Tbl2Nam = ""
                     Exit Sub
 
                 Case 2 ' table 1 screen
@@ -203,7 +217,9 @@ Partial Public Class Form1
 
                     Else
 
-                        If Tables1.SelectedIndex <> -1 And Tables2.SelectedIndex <> -1 Then
+                        ' The tables must still be loaded: a compare clears them, and their picks
+                        ' stay in the lists until the Database tabs fill those again.
+                        If Tables1.SelectedIndex <> -1 And Tables2.SelectedIndex <> -1 And Tbl1Nam <> "" And Tbl2Nam <> "" Then
 
                             cmpDBs()
                             cmpSPs()
@@ -547,7 +563,7 @@ Partial Public Class Form1
 
         ' get Functions's
         If (MainMenu1.MenuItems.Item(1).MenuItems.Item(4).Checked = True) Then
-            sQLstmt1 = "Select name from sysobjects where xtype in ('TR','TF') order by xtype, name"
+            sQLstmt1 = "Select name from sysobjects where xtype in ('TR','TF','FN') order by xtype, name"
             mSelectCommand1.CommandText = sQLstmt1 'members
             mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
             tblCount1 = 0
@@ -751,7 +767,7 @@ Partial Public Class Form1
 
         ' get Functions's
         If (MainMenu1.MenuItems.Item(1).MenuItems.Item(4).Checked = True) Then
-            sQLstmt2 = "Select name from sysobjects where xtype in ('TR','TF') order by xtype, name"
+            sQLstmt2 = "Select name from sysobjects where xtype in ('TR','TF','FN') order by xtype, name"
             mSelectCommand1.CommandText = sQLstmt2 'members
             mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
             tblCount2 = 0

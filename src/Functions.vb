@@ -160,13 +160,12 @@ Module Functions
             ' The lookup runs in the connection's current database, the one chosen on Database1,
             ' where the triggers were listed.
             Dim reader As SqlClient.SqlDataReader
-            st1 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'TR' and name = @name"
+            st1 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'TR' and name = @name order by colid"
             Cmd11.CommandText = (st1)
             Cmd11.Parameters.AddWithValue("@name", Trig1Nam.ToString)
             reader = Cmd11.ExecuteReader(CommandBehavior.SequentialAccess)
-            ' Only the first returned row is read. If the trigger is missing on either side, the
-            ' function exits with its default 0 and adds nothing to the list, the same result as a
-            ' matching pair.
+            ' If the trigger is missing on either side, the function exits with its default 0 and
+            ' adds nothing to the list, the same result as a matching pair.
             If reader.Read() Then
                 'read the text and the datetime of the triggers
                 st1 = reader.GetString(0)
@@ -174,6 +173,10 @@ Module Functions
                 ' current culture and has no fractions of a second, so times less than a second
                 ' apart count as identical.
                 stDtTmp1 = CType(reader.GetDateTime(1), String)
+                ' Text longer than 4000 characters goes on in the next rows, in colid order.
+                While reader.Read()
+                    st1 = st1 + reader.GetString(0)
+                End While
             Else
                 reader.Close()
                 Exit Function
@@ -182,7 +185,7 @@ Module Functions
             reader = Nothing
             Dim Cmd12 As SqlClient.SqlCommand
             Cmd12 = hndl1.SqlConnection2.CreateCommand
-            st2 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'TR' and name = @name"
+            st2 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'TR' and name = @name order by colid"
             Cmd12.CommandText = (st2)
             Cmd12.Parameters.AddWithValue("@name", Trig2Nam.ToString)
             reader = Cmd12.ExecuteReader(CommandBehavior.SequentialAccess)
@@ -190,6 +193,9 @@ Module Functions
                 'read the text and the datetime of the triggers
                 st2 = reader.GetString(0)
                 stDtTmp2 = CType(reader.GetDateTime(1), String)
+                While reader.Read()
+                    st2 = st2 + reader.GetString(0)
+                End While
             Else
                 reader.Close()
                 Exit Function
@@ -254,7 +260,7 @@ Module Functions
             Dim Cmd11 As SqlClient.SqlCommand
             Cmd11 = hndl1.SqlConnection1.CreateCommand
             Dim reader As SqlClient.SqlDataReader
-            st1 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'V' and name = @name"
+            st1 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'V' and name = @name order by colid"
             Cmd11.CommandText = (st1)
             Cmd11.Parameters.AddWithValue("@name", vw1Nam.ToString)
             reader = Cmd11.ExecuteReader(CommandBehavior.SequentialAccess)
@@ -263,6 +269,10 @@ Module Functions
                 'read the text and the datetime of the Views
                 st1 = reader.GetString(0)
                 stDtTmp1 = CType(reader.GetDateTime(1), String)
+                ' Text longer than 4000 characters goes on in the next rows, in colid order.
+                While reader.Read()
+                    st1 = st1 + reader.GetString(0)
+                End While
             Else
                 reader.Close()
                 GoTo Bye
@@ -271,7 +281,7 @@ Module Functions
             reader = Nothing
             Dim Cmd12 As SqlClient.SqlCommand
             Cmd12 = hndl1.SqlConnection2.CreateCommand
-            st2 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'V' and name = @name"
+            st2 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'V' and name = @name order by colid"
             Cmd12.CommandText = (st2)
             Cmd12.Parameters.AddWithValue("@name", vw2Nam.ToString)
             reader = Cmd12.ExecuteReader(CommandBehavior.SequentialAccess)
@@ -280,6 +290,9 @@ Module Functions
                 'read the text and the datetime of the Views
                 st2 = reader.GetString(0)
                 stDtTmp2 = CType(reader.GetDateTime(1), String)
+                While reader.Read()
+                    st2 = st2 + reader.GetString(0)
+                End While
             Else
                 reader.Close()
                 GoTo Bye
@@ -341,13 +354,17 @@ Bye:    ViewCompare = retval
             Dim Cmd11 As SqlClient.SqlCommand
             Cmd11 = hndl1.SqlConnection1.CreateCommand
             Dim reader As SqlClient.SqlDataReader
-            st1 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'P' and name = @name"
+            st1 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'P' and name = @name order by colid"
             Cmd11.CommandText = (st1)
             Cmd11.Parameters.AddWithValue("@name", sp1nam.ToString)
             reader = Cmd11.ExecuteReader(CommandBehavior.SequentialAccess)
             If reader.Read() Then
                 st1 = reader.GetString(0)
                 stDtTmp1 = CType(reader.GetDateTime(1), String)
+                ' Text longer than 4000 characters goes on in the next rows, in colid order.
+                While reader.Read()
+                    st1 = st1 + reader.GetString(0)
+                End While
             Else
                 ' A missing procedure shows a message box and returns 0, so the string search
                 ' below is skipped.
@@ -360,7 +377,7 @@ Bye:    ViewCompare = retval
             reader = Nothing
             Dim Cmd12 As SqlClient.SqlCommand
             Cmd12 = hndl1.SqlConnection2.CreateCommand
-            st2 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'P' and name = @name"
+            st2 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'P' and name = @name order by colid"
             Cmd12.CommandText = (st2)
             Cmd12.Parameters.AddWithValue("@name", sp2nam.ToString)
             reader = Cmd12.ExecuteReader(CommandBehavior.SequentialAccess)
@@ -369,6 +386,9 @@ Bye:    ViewCompare = retval
                 'read the text and the datetime of the Stored Procedure
                 st2 = reader.GetString(0)
                 stDtTmp2 = CType(reader.GetDateTime(1), String)
+                While reader.Read()
+                    st2 = st2 + reader.GetString(0)
+                End While
             Else
                 st2 = "Did Not find Stored Procedure " + sp2nam.ToString + " in " + db2nam
                 MsgBox(st2)
@@ -402,12 +422,12 @@ Bye:    ViewCompare = retval
                 ' SrchStr1 is searched in the first procedure and SrchStr2 in the second, only
                 ' after both procedures were found.
                 loc1 = st1.IndexOf(hndl1.SrchStr1.Text)
-                If loc1 > 0 And loc1 < st1.Length() Then
+                If loc1 >= 0 And loc1 < st1.Length() And hndl1.SrchStr1.Text <> "" Then
                     stMsg = "The search string is found in " + sp1nam
                     hndl1.Cmpr1.Items.Add(stMsg)
                 End If
                 loc1 = st2.IndexOf(hndl1.SrchStr2.Text)
-                If loc1 > 0 And loc1 < st2.Length Then
+                If loc1 >= 0 And loc1 < st2.Length And hndl1.SrchStr2.Text <> "" Then
                     stMsg = "The search string is found in " + sp2nam
                     hndl1.Cmpr1.Items.Add(stMsg)
                 End If
@@ -541,11 +561,11 @@ Bye:    ViewCompare = retval
             hndl1.Cmpr1.Items.Add(st1)
         End If
 
+DataComp:
         reader1.Close()
         reader2.Close()
         reader1 = Nothing
         reader2 = Nothing
-DataComp:
         mDataCompare = retval
     End Function
 

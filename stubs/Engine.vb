@@ -22,7 +22,7 @@ Public Class Engine
     Public Shared Logins As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
 
     Private Const Catalog As String = "create table sysobjects (id integer primary key, name nvarchar(128), xtype nvarchar(2), crdate datetime);" & _
-        "create table syscomments (id int, text nvarchar(4000));"
+        "create table syscomments (id int, colid smallint, text nvarchar(4000));"
     Private Const Opts As RegexOptions = RegexOptions.IgnoreCase Or RegexOptions.Singleline
     Private Const NamePart As String = "(?:\[[^\]]+\]|[\w@#$]+)"
 
@@ -108,7 +108,10 @@ Public Class Engine
             cmd.Parameters.Add(New SqliteParameter("@x", xtype))
             cmd.Parameters.Add(New SqliteParameter("@d", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture)))
             Dim id As Long = CLng(cmd.ExecuteScalar())
-            If text IsNot Nothing Then Run(Conn, "insert into syscomments (id, text) values (@p0, @p1)", id, text)
+            ' As SQL Server keeps it: the text in rows of at most 4000 characters, numbered by colid.
+            For colid As Integer = 0 To If(text Is Nothing, -1, (text.Length - 1) \ 4000)
+                Run(Conn, "insert into syscomments (id, colid, text) values (@p0, @p1, @p2)", id, colid + 1, text.Substring(colid * 4000, Math.Min(4000, text.Length - colid * 4000)))
+            Next
         End Using
     End Sub
 

@@ -41,6 +41,12 @@ Public Class CompareTests
                        Assert.Contains("Total Rows Compared = 3", lines)
                        Assert.Contains(lines, Function(s) s.EndsWith(".dbo.Sales1.Customers and " & Server & ".dbo.Sales2.Customers Don't match"))
                        Assert.Equal(Drawing.Color.Red, f.Cmpr1.ForeColor)
+
+                       ' Back on the Compare tab with no table loaded again, nothing is compared.
+                       Dim count As Integer = f.Cmpr1.Items.Count
+                       f.TabControl1.SelectedIndex = 4
+                       f.TabControl1.SelectedIndex = 6
+                       Assert.Equal(count, f.Cmpr1.Items.Count)
                        f.Close()
                    End Sub)
     End Sub
@@ -90,6 +96,46 @@ Public Class CompareTests
                        Assert.Equal(Drawing.Color.Red, f.Cmpr1.ForeColor)
                        f.Close()
                    End Sub)
+    End Sub
+
+    ''' <summary>Runs a batch in a database of the stand-in, as another client does.</summary>
+    Private Shared Sub Run(ByVal database As String, ByVal sql As String)
+        Using c As New SqlClient.SqlConnection("User=" & User & ";Password=" & Password & ";data source=" & Server & ";initial catalog=" & database)
+            c.Open()
+            Dim cmd As SqlClient.SqlCommand = c.CreateCommand()
+            cmd.CommandText = sql
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TextsLongerThanOneCommentRow()
+        ' Alike in their first 4000 characters, so they differ only in their second syscomments row.
+        Dim filler As New String("-"c, 4000)
+        For Each db As String In {"Sales1", "Sales2"}
+            Run(db, "CREATE PROCEDURE LongProc AS SELECT 1 /*" & filler & db & "*/")
+            Run(db, "CREATE TRIGGER trLong ON Orders FOR DELETE AS PRINT '" & filler & db & "'")
+            Run(db, "CREATE VIEW vLong AS SELECT id /*" & filler & db & "*/ FROM Orders")
+        Next
+        Try
+            OnUiThread(Sub()
+                           Dim f As Form1 = DatabaseTests.ConnectedWithAllLists()
+                           Dim lines As List(Of String) = Compare(f, "Orders", "Orders",
+                               Sub()
+                                   Pick(f.SP_s1, "LongProc") : Pick(f.SP_s2, "LongProc")
+                                   Pick(f.Funct1, "trLong") : Pick(f.Funct2, "trLong")
+                                   Pick(f.Views1, "vLong") : Pick(f.Views2, "vLong")
+                               End Sub)
+                           Assert.Contains("The Stored Procedures [LongProc] and [LongProc] are different", lines)
+                           Assert.Contains("The Triggers [trLong] and [trLong] are different", lines)
+                           Assert.Contains("The Views [vLong] and [vLong] are Different", lines)
+                           f.Close()
+                       End Sub)
+        Finally
+            For Each db As String In {"Sales1", "Sales2"}
+                Run(db, "drop view vLong; delete from syscomments where id in (select id from sysobjects where name in ('LongProc', 'trLong', 'vLong')); delete from sysobjects where name in ('LongProc', 'trLong', 'vLong')")
+            Next
+        End Try
     End Sub
 
     <Fact>

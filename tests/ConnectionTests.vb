@@ -69,6 +69,12 @@ Public Class ServerInfoTests
                        Assert.Equal(3, f.ServInfo2.Items.Count)
                        Assert.Contains("stand-in", CStr(f.ServInfo1.Items(0)))
                        Assert.Contains("SQLite", CStr(f.ServInfo2.Items(1)))
+
+                       ' The second server typed again after connecting reconnects on the next tab.
+                       f.TabControl1.SelectedIndex = 0
+                       f.Server2.Text = "" : f.Server2.Text = Server
+                       f.TabControl1.SelectedIndex = 1
+                       Assert.Equal(3, f.ServInfo2.Items.Count)
                        f.Close()
                    End Sub)
     End Sub

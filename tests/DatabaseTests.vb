@@ -29,7 +29,7 @@ Public Class DatabaseTests
                        Assert.Equal("Archive,Customers,Orders,Products", Items(f.Tables1))
                        Assert.Equal("vCustomers,vOrders", Items(f.Views1))
                        Assert.Equal("GetCustomers,GetOrders", Items(f.SP_s1))
-                       Assert.Equal("trCustomersUpdate,trOrdersInsert", Items(f.Funct1))
+                       Assert.Equal("OrderTotal,trCustomersUpdate,trOrdersInsert", Items(f.Funct1))
                        Assert.Equal("CK_Orders_Amount,FK_Orders_Customers,PK_Customers,PK_Orders,UQ_Products_Name", Items(f.RI_s1))
                        Dim jobsAndPackages As String = " --- DTS ---, --- Jobs ---,Export orders,Import customers,Nightly backup,Rebuild indexes"
                        Assert.Equal(jobsAndPackages, Items(f.DTS1))
@@ -37,6 +37,7 @@ Public Class DatabaseTests
                        f.TabControl1.SelectedIndex = 3
                        f.Databases2.SelectedItem = "Sales2"
                        Assert.Equal("Customers,Orders,Products", Items(f.Tables2))
+                       Assert.Equal("OrderTotal,trCustomersUpdate,trOrdersInsert", Items(f.Funct2))
                        f.Tables2.SelectedItem = "Orders"
                        f.TabControl1.SelectedIndex = 4
                        Pump(300)
@@ -46,7 +47,8 @@ Public Class DatabaseTests
                        Pump(300)
                        Assert.Equal(2, f.DataSet11.Tables("Ordersb").Rows.Count)
 
-                       ' Another table picked afterwards is the one shown.
+                       ' Another table picked afterwards, after a visit to Server Info, is the one shown.
+                       f.TabControl1.SelectedIndex = 1
                        f.TabControl1.SelectedIndex = 2
                        f.Databases1.SelectedItem = "Sales1"
                        f.Tables1.SelectedItem = "Orders"
