@@ -1,3 +1,5 @@
+Option Strict Off
+Option Explicit On
 Imports System
 Imports System.Drawing
 Imports System.ComponentModel
