@@ -23,8 +23,7 @@ Public Class ClsModle
             ofd.AddExtension = True
             ofd.ValidateNames = False
             dr = ofd.ShowDialog
-            ' A result of 1 is DialogResult.OK.
-            If dr = 1 Then
+            If dr = DialogResult.OK Then
                 Form1.prjName = ofd.FileName
 
 
@@ -55,7 +54,7 @@ Public Class ClsModle
             ofd.AddExtension = True
             ofd.ValidateNames = False
             dr = ofd.ShowDialog
-            If dr = 1 Then
+            If dr = DialogResult.OK Then
                 ' The results file has a name of its own; the project keeps prjName.
                 Dim txtName As String = ofd.FileName
 
@@ -83,7 +82,7 @@ Public Class ClsModle
         ofd.DefaultExt = ".cpj"
         ofd.Filter = "Project files (*.cpj)|*.cpj|All files (*.*)|*.*"
         dr = ofd.ShowDialog
-        If dr = 1 Then
+        If dr = DialogResult.OK Then
             Form1.prjName = ofd.FileName
             Microsoft.VisualBasic.FileSystem.FileOpen(1, Form1.prjName, OpenMode.Input, OpenAccess.Read)
 

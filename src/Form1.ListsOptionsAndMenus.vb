@@ -6,9 +6,10 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Values run 0 to 12 in this order. 0 to 11 match the MainMenu1.MenuItems(1).MenuItems(n)
-    ''' indexes that the check box handlers write (CheckBox1 is 0, CheckBox2 is 1, Views is 2,
-    ''' CheckBox3 to CheckBox11 are 3 to 11), so keep both in the same order.
+    ''' Values run 0 to 12 in this order. 0 to 11 match the
+    ''' MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(n) indexes that the check box handlers write
+    ''' (CheckBox1 is 0, CheckBox2 is 1, Views is 2, CheckBox3 to CheckBox11 are 3 to 11), so keep
+    ''' both in the same order.
     ''' </summary>
     Enum CompareItems As Integer
         enumDatabases
@@ -29,7 +30,7 @@ Partial Public Class Form1
     Private Sub Tables1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tables1.SelectedIndexChanged
         ' Data loads only while the Tables entry (menu item 1, kept in step with CheckBox2) is
         ' checked; a table picked after another replaces it in the grid.
-        If MainMenu1.MenuItems(1).MenuItems(1).Checked Then
+        If MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumTables).Checked Then
 
             'Build a query string, using the name of the item selected.
 
@@ -80,7 +81,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Tables2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tables2.SelectedIndexChanged
-        If MainMenu1.MenuItems(1).MenuItems(1).Checked Then
+        If MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumTables).Checked Then
             'Build a query string, using the name of the item selected.
 
             Dim strQuery As String
@@ -226,7 +227,7 @@ Partial Public Class Form1
 
     Private Sub Jobs1()
         ' Menu item 10 is the one CheckBox10 keeps in step.
-        If MainMenu1.MenuItems(1).MenuItems(10).Checked Then
+        If MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumJobs).Checked Then
             Dim CntJobs As Integer
             Dim cmd As SqlCommand
             Dim dr As SqlDataReader
@@ -263,12 +264,12 @@ Partial Public Class Form1
             numJob1 = CntJobs
             dr.Close()
             dr = Nothing
-        ElseIf Not MainMenu1.MenuItems(1).MenuItems(11).Checked Then
+        ElseIf Not MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumDTS).Checked Then
             DTS1.BackColor = SystemColors.InactiveCaptionText
         End If
     End Sub
     Private Sub Jobs2()
-        If MainMenu1.MenuItems(1).MenuItems(10).Checked Then
+        If MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumJobs).Checked Then
             Dim cntJobs As Integer
             Dim cmd As SqlCommand
             Dim dr As SqlDataReader
@@ -302,12 +303,12 @@ Partial Public Class Form1
             numJob2 = cntJobs
             dr.Close()
             dr = Nothing
-        ElseIf Not MainMenu1.MenuItems(1).MenuItems(11).Checked Then
+        ElseIf Not MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumDTS).Checked Then
             DTS2.BackColor = SystemColors.InactiveCaptionText
         End If
     End Sub
     Private Sub DTSck1()
-        If MainMenu1.MenuItems(1).MenuItems(11).Checked Then
+        If MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumDTS).Checked Then
             Dim CntDTS As Integer
             Dim cmd As SqlCommand
             Dim dr As SqlDataReader
@@ -342,12 +343,12 @@ Partial Public Class Form1
             numDTS1 = CntDTS
             dr.Close()
             dr = Nothing
-        ElseIf Not MainMenu1.MenuItems(1).MenuItems(10).Checked Then
+        ElseIf Not MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumJobs).Checked Then
             DTS1.BackColor = SystemColors.InactiveCaptionText
         End If
     End Sub
     Private Sub DTSck2()
-        If MainMenu1.MenuItems(1).MenuItems(11).Checked Then
+        If MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumDTS).Checked Then
             Dim CntDTS As Integer
             Dim cmd As SqlCommand
             Dim dr As SqlDataReader
@@ -381,7 +382,7 @@ Partial Public Class Form1
             numDTS2 = CntDTS
             dr.Close()
             dr = Nothing
-        ElseIf Not MainMenu1.MenuItems(1).MenuItems(10).Checked Then
+        ElseIf Not MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumJobs).Checked Then
             DTS2.BackColor = SystemColors.InactiveCaptionText
         End If
     End Sub
@@ -571,11 +572,11 @@ Partial Public Class Form1
             Exit Sub
         End If
         If CheckBox1.Checked Then
-            MainMenu1.MenuItems(1).MenuItems(0).Checked = True
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumDatabases).Checked = True
             ' Checking still marks the menu item; the message box does not undo it.
             MsgBox("Full database compare is under construction")
         Else
-            MainMenu1.MenuItems(1).MenuItems(0).Checked = False
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumDatabases).Checked = False
         End If
     End Sub
 
@@ -584,9 +585,9 @@ Partial Public Class Form1
             Exit Sub
         End If
         If CheckBox2.Checked Then
-            MainMenu1.MenuItems(1).MenuItems(1).Checked = True
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumTables).Checked = True
         Else
-            MainMenu1.MenuItems(1).MenuItems(1).Checked = False
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumTables).Checked = False
         End If
     End Sub
 
@@ -594,9 +595,9 @@ Partial Public Class Form1
         ' Unlike the numbered check boxes, this handler has no Up check, so it writes menu item 2
         ' at any time.
         If Views.Checked = True Then
-            MainMenu1.MenuItems(1).MenuItems(2).Checked = True
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumViews).Checked = True
         Else
-            MainMenu1.MenuItems(1).MenuItems(2).Checked = False
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumViews).Checked = False
         End If
     End Sub
 
@@ -619,9 +620,9 @@ Partial Public Class Form1
             Exit Sub
         End If
         If CheckBox3.Checked Then
-            MainMenu1.MenuItems(1).MenuItems(3).Checked = True
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumSP).Checked = True
         Else
-            MainMenu1.MenuItems(1).MenuItems(3).Checked = False
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumSP).Checked = False
         End If
     End Sub
 
@@ -630,9 +631,9 @@ Partial Public Class Form1
             Exit Sub
         End If
         If CheckBox4.Checked Then
-            MainMenu1.MenuItems(1).MenuItems(4).Checked = True
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumTrig).Checked = True
         Else
-            MainMenu1.MenuItems(1).MenuItems(4).Checked = False
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumTrig).Checked = False
         End If
     End Sub
 
@@ -641,9 +642,9 @@ Partial Public Class Form1
             Exit Sub
         End If
         If CheckBox5.Checked Then
-            MainMenu1.MenuItems(1).MenuItems(5).Checked = True
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumRI).Checked = True
         Else
-            MainMenu1.MenuItems(1).MenuItems(5).Checked = False
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumRI).Checked = False
         End If
     End Sub
 
@@ -652,9 +653,9 @@ Partial Public Class Form1
             Exit Sub
         End If
         If CheckBox6.Checked Then
-            MainMenu1.MenuItems(1).MenuItems(6).Checked = True
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumData).Checked = True
         Else
-            MainMenu1.MenuItems(1).MenuItems(6).Checked = False
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumData).Checked = False
         End If
 
     End Sub
@@ -664,9 +665,9 @@ Partial Public Class Form1
             Exit Sub
         End If
         If CheckBox7.Checked Then
-            MainMenu1.MenuItems(1).MenuItems(7).Checked = True
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumRows).Checked = True
         Else
-            MainMenu1.MenuItems(1).MenuItems(7).Checked = False
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumRows).Checked = False
         End If
     End Sub
 
@@ -675,9 +676,9 @@ Partial Public Class Form1
             Exit Sub
         End If
         If CheckBox8.Checked Then
-            MainMenu1.MenuItems(1).MenuItems(8).Checked = True
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumCols).Checked = True
         Else
-            MainMenu1.MenuItems(1).MenuItems(8).Checked = False
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumCols).Checked = False
         End If
     End Sub
 
@@ -686,9 +687,9 @@ Partial Public Class Form1
             Exit Sub
         End If
         If CheckBox9.Checked Then
-            MainMenu1.MenuItems(1).MenuItems(9).Checked = True
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumTypes).Checked = True
         Else
-            MainMenu1.MenuItems(1).MenuItems(9).Checked = False
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumTypes).Checked = False
         End If
     End Sub
 
@@ -697,9 +698,9 @@ Partial Public Class Form1
             Exit Sub
         End If
         If CheckBox10.Checked Then
-            MainMenu1.MenuItems(1).MenuItems(10).Checked = True
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumJobs).Checked = True
         Else
-            MainMenu1.MenuItems(1).MenuItems(10).Checked = False
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumJobs).Checked = False
         End If
     End Sub
 
@@ -708,9 +709,9 @@ Partial Public Class Form1
             Exit Sub
         End If
         If CheckBox11.Checked Then
-            MainMenu1.MenuItems(1).MenuItems(11).Checked = True
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumDTS).Checked = True
         Else
-            MainMenu1.MenuItems(1).MenuItems(11).Checked = False
+            MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(CompareItems.enumDTS).Checked = False
         End If
     End Sub
 

@@ -212,7 +212,7 @@ Partial Public Class Form1
                     Cursor.Current = Cursors.WaitCursor
                     ' When this menu option is checked, no comparison runs, and the connections
                     ' and DataSet11 are left as they are.
-                    If MainMenu1.MenuItems.Item(1).MenuItems.Item(0).Checked Then
+                    If MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumDatabases).Checked Then
                         myComp = 1
 
                     Else
@@ -245,7 +245,7 @@ Partial Public Class Form1
                                 ' The data comparison runs only when the Data option is checked and
                                 ' the column and data-type checks found no differences, so it never
                                 ' compares rows of tables with different layouts.
-                                If myNearComp = 0 And MainMenu1.MenuItems.Item(1).MenuItems.Item(6).Checked Then
+                                If myNearComp = 0 And MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumData).Checked Then
                                     myNearComp = mDataCompare(Tables1.SelectedItem, Tables2.SelectedItem)
                                 End If
                                 q = Server1.Text + ".dbo." & Databases1.SelectedItem & "." & Tables1.SelectedItem & " and "
@@ -463,7 +463,7 @@ Partial Public Class Form1
         mSqlDataReader1.Read()
         mSqlDataReader1.Close()
         mSqlDataReader1 = Nothing
-        If (MainMenu1.MenuItems.Item(1).MenuItems.Item(1).Checked = True) Then
+        If (MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumTables).Checked = True) Then
             sQLstmt1 = "Select name from sysobjects where xtype = 'U'"
             mSelectCommand1.CommandText = sQLstmt1 'members
             mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
@@ -495,7 +495,7 @@ Partial Public Class Form1
         End If
 
         ' get RI's
-        If (MainMenu1.MenuItems.Item(1).MenuItems.Item(5).Checked = True) Then
+        If (MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumRI).Checked = True) Then
             sQLstmt1 = "Select name from sysobjects where xtype in ('PK','UQ','F','IF','FK','C') order by xtype, name"
             mSelectCommand1.CommandText = sQLstmt1 'members
             mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
@@ -520,7 +520,7 @@ Partial Public Class Form1
 
 
         ' get Views's
-        If (MainMenu1.MenuItems.Item(1).MenuItems.Item(2).Checked = True) Then
+        If (MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumViews).Checked = True) Then
             sQLstmt1 = "Select name from sysobjects where xtype = 'V'"
             mSelectCommand1.CommandText = sQLstmt1 'members
             mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
@@ -562,7 +562,7 @@ Partial Public Class Form1
         End If
 
         ' get Functions's
-        If (MainMenu1.MenuItems.Item(1).MenuItems.Item(4).Checked = True) Then
+        If (MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumTrig).Checked = True) Then
             sQLstmt1 = "Select name from sysobjects where xtype in ('TR','TF','FN') order by xtype, name"
             mSelectCommand1.CommandText = sQLstmt1 'members
             mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
@@ -586,7 +586,7 @@ Partial Public Class Form1
         End If
 
         ' get SP's
-        If (MainMenu1.MenuItems.Item(1).MenuItems.Item(3).Checked = True) Then
+        If (MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumSP).Checked = True) Then
             sQLstmt1 = "Select name from sysobjects where xtype = 'P' order by name"
             mSelectCommand1.CommandText = sQLstmt1 'members
             mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
@@ -675,7 +675,7 @@ Partial Public Class Form1
         mSqlDataReader1.Read()
         mSqlDataReader1.Close()
         mSqlDataReader1 = Nothing
-        If (MainMenu1.MenuItems.Item(1).MenuItems.Item(1).Checked = True) Then
+        If (MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumTables).Checked = True) Then
             sQLstmt2 = "Select name from sysobjects where xtype = 'U'"
             mSelectCommand1.CommandText = sQLstmt2 'members
             mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
@@ -702,7 +702,7 @@ Partial Public Class Form1
         End If
 
         ' get RI's
-        If (MainMenu1.MenuItems.Item(1).MenuItems.Item(5).Checked = True) Then
+        If (MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumRI).Checked = True) Then
             sQLstmt2 = "Select name from sysobjects where xtype in ('PK','UQ','F','IF','FK','C') order by xtype, name"
             mSelectCommand1.CommandText = sQLstmt2 'members
             mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
@@ -727,7 +727,7 @@ Partial Public Class Form1
 
 
         ' get Views's
-        If (MainMenu1.MenuItems.Item(1).MenuItems.Item(2).Checked = True) Then
+        If (MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumViews).Checked = True) Then
             sQLstmt2 = "Select name from sysobjects where xtype = 'V' order by name"
             mSelectCommand1.CommandText = sQLstmt2 'members
             mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
@@ -766,7 +766,7 @@ Partial Public Class Form1
         End If
 
         ' get Functions's
-        If (MainMenu1.MenuItems.Item(1).MenuItems.Item(4).Checked = True) Then
+        If (MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumTrig).Checked = True) Then
             sQLstmt2 = "Select name from sysobjects where xtype in ('TR','TF','FN') order by xtype, name"
             mSelectCommand1.CommandText = sQLstmt2 'members
             mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
@@ -788,7 +788,7 @@ Partial Public Class Form1
 
         End If
         ' get SP's
-        If (MainMenu1.MenuItems.Item(1).MenuItems.Item(3).Checked = True) Then
+        If (MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumSP).Checked = True) Then
             sQLstmt2 = "Select name from sysobjects where xtype = 'P' order by name"
             mSelectCommand1.CommandText = sQLstmt2 'members
             mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)

@@ -27,9 +27,8 @@ Module Functions
     Public hndl1 As Form1
 
     ''' <summary>
-    ''' The compare submenu items used below are addressed by position: 2 views, 3 procedures, 4
-    ''' triggers, 6 data, 7 row count, 8 column count, 9 column types. Reordering that submenu
-    ''' changes which check each function obeys.
+    ''' The compare submenu items used below are addressed by position, as Form1.CompareItems
+    ''' names them. Reordering that submenu changes which check each function obeys.
     ''' </summary>
     Enum MnuItems
         mnuFile = 0
@@ -154,7 +153,7 @@ Module Functions
         Dim retval As Integer = 0
 
 
-        If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(4).Checked And Not hndl1.Funct1.SelectedIndex = -1 And Not hndl1.Funct2.SelectedIndex = -1 Then
+        If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(Form1.CompareItems.enumTrig).Checked And Not hndl1.Funct1.SelectedIndex = -1 And Not hndl1.Funct2.SelectedIndex = -1 Then
             Dim Cmd11 As SqlClient.SqlCommand
             Cmd11 = hndl1.SqlConnection1.CreateCommand
             ' The lookup runs in the connection's current database, the one chosen on Database1,
@@ -256,7 +255,7 @@ Module Functions
 
         ' No USE is issued here, so the lookup runs in the connection's current database, the one
         ' chosen on each Database tab.
-        If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(2).Checked And Not hndl1.Views1.SelectedIndex = -1 And Not hndl1.Views2.SelectedIndex = -1 Then
+        If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(Form1.CompareItems.enumViews).Checked And Not hndl1.Views1.SelectedIndex = -1 And Not hndl1.Views2.SelectedIndex = -1 Then
             Dim Cmd11 As SqlClient.SqlCommand
             Cmd11 = hndl1.SqlConnection1.CreateCommand
             Dim reader As SqlClient.SqlDataReader
@@ -350,7 +349,7 @@ Bye:    ViewCompare = retval
         Dim retval As Integer = 0
         Dim loc1 As Integer
 
-        If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(3).Checked And Not hndl1.SP_s1.SelectedIndex = -1 And Not hndl1.SP_s2.SelectedIndex = -1 Then
+        If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(Form1.CompareItems.enumSP).Checked And Not hndl1.SP_s1.SelectedIndex = -1 And Not hndl1.SP_s2.SelectedIndex = -1 Then
             Dim Cmd11 As SqlClient.SqlCommand
             Cmd11 = hndl1.SqlConnection1.CreateCommand
             Dim reader As SqlClient.SqlDataReader
@@ -586,7 +585,7 @@ DataComp:
         Dim j As Integer
         Dim retval As Integer = 0
 
-        If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(6).Checked Then
+        If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(Form1.CompareItems.enumData).Checked Then
             'use the smaller column count
             imgErr = False
             maxCol = hndl1.DataSet11.Tables(db2nam).Columns.Count
@@ -664,7 +663,7 @@ DataComp:
         Dim stTmp As String
         Dim retval As Integer = 0
 
-        If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(9).Checked Then
+        If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(Form1.CompareItems.enumTypes).Checked Then
             ' first check if the datatype of the column is different
             j = 0
             ' Column types are compared by position; columns beyond the second table's count are
@@ -690,7 +689,7 @@ DataComp:
     Function RowOK(ByVal db1nam As String, ByVal db2nam As String) As Integer
         Dim retval As Integer = 0
 
-        If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(7).Checked Then
+        If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(Form1.CompareItems.enumRows).Checked Then
             ' check if the associated rows are identical or not
             If hndl1.DataSet11.Tables(db1nam).Rows.Count <> hndl1.DataSet11.Tables(db2nam).Rows.Count Then
                 hndl1.Cmpr1.ForeColor = Color.Red
@@ -703,7 +702,7 @@ DataComp:
 
     Function ColOK(ByVal db1nam As String, ByVal db2nam As String) As Integer
         Dim retval As Integer = 0
-        If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(8).Checked Then
+        If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(Form1.CompareItems.enumCols).Checked Then
             'Second check if the associated columns are equal or not
             If hndl1.DataSet11.Tables(db1nam).Columns.Count <> hndl1.DataSet11.Tables(db2nam).Columns.Count Then
                 hndl1.Cmpr1.ForeColor = Color.Red
