@@ -27,9 +27,6 @@ Public Class ClsModle
                 Form1.prjName = ofd.FileName
 
 
-                Dim loc As Integer
-
-                loc = Form1.prjName.LastIndexOf(".")
                 ' Keeps any name whose last dot is followed by exactly three characters. For
                 ' example, "proj.cpj" has its dot at 4 with length 8, so it is kept, while "proj"
                 ' gets ".cpj" added.
@@ -59,9 +56,6 @@ Public Class ClsModle
                 Dim txtName As String = ofd.FileName
 
 
-                Dim loc As Integer
-
-                loc = txtName.LastIndexOf(".")
                 If txtName.LastIndexOf(".") <> (txtName.Length - 4) Then
                     txtName = txtName & ".Txt"
                 End If
@@ -211,7 +205,6 @@ Public Class ClsModle
     ''' </summary>
     Public Shared Function getItem(ByVal list As String, ByVal cnt As Integer) As String
         Dim start As Integer
-        Dim tmpstring As String = ""
         If cnt > 0 Then
             Dim i As Integer
             For i = 0 To cnt - 1
@@ -221,9 +214,7 @@ Public Class ClsModle
         End If
         Dim loc = list.IndexOf(",", start)
         If loc = -1 Then loc = list.Length
-        tmpstring = list.Substring(start, loc - start)
-
-        getItem = tmpstring
+        getItem = list.Substring(start, loc - start)
     End Function
 #End Region
 

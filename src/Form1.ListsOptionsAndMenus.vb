@@ -51,7 +51,7 @@ Partial Public Class Form1
             SqlCommand1.CommandText = strQuery
 
             'Remove the previous table if there is one
-            If Tbl1Nam.ToString <> "" Then
+            If Tbl1Nam <> "" Then
                 ' Removing before Add matters when the same table is picked again, because Add
                 ' throws on a name already in the collection. Remove throws if the name is not
                 ' there.
@@ -97,7 +97,7 @@ Partial Public Class Form1
             SqlCommand2.CommandText = strQuery
 
             'Remove the previous table if there is one
-            If Tbl2Nam.ToString <> "" Then
+            If Tbl2Nam <> "" Then
                 ' Tbl2Nam must be "" or a table still in DataSet11, or Remove throws.
                 DataSet11.Tables.Remove(Tbl2Nam)
             End If
@@ -747,8 +747,6 @@ Partial Public Class Form1
         ' which set both flags. Clearing them here means only later user edits count as changes.
         Changed1 = False
         Changed2 = False
-
-        Dim aVer As New System.Version(1, 0, 1, 1)
     End Sub
 
     Private Shared Sub TimerEventProcessor(ByVal myObject As Object, _
@@ -790,7 +788,7 @@ Partial Public Class Form1
 
         End Try
         ' Any section name other than "Connection1" fills the side 2 controls.
-        If conn.ToString = "Connection1" Then
+        If conn = "Connection1" Then
             User1.Text = usr
             Server1.Text = val
             Integrated1.Checked = getStateVal(intgr)

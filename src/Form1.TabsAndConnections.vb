@@ -1,7 +1,6 @@
 Imports System.Data.Sql
 Imports System.Data.SqlClient
 Imports System.text.RegularExpressions
-Imports PublicFunctions
 Imports Microsoft.Win32
 Imports System.Web.Mail
 
@@ -10,8 +9,6 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Private Sub TabControl1_TabIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.TabIndexChanged
-        Dim a As Integer
-        a = TabControl1.TabCount
     End Sub
 
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
@@ -23,7 +20,6 @@ Partial Public Class Form1
         Dim mSqlDataReader1 As SqlDataReader
         Dim q As String
         Dim myComp As Integer
-        i = TabControl1.TabCount
         i = TabControl1.SelectedIndex
         ' Only tabs 0 through 6 get per-tab processing. Any higher index is ignored.
         If i < 7 Then
@@ -547,9 +543,9 @@ Partial Public Class Form1
                 ' On entry sQLstmt1 still holds the views query text, which is not empty, so the
                 ' loop runs at least once. It then walks positions 0, 1, 2 and so on of the saved
                 ' entry until getItem returns an empty string.
-                While Not sQLstmt1.ToString = ""
+                While Not sQLstmt1 = ""
                     sQLstmt1 = ClsModle.getItem(curTbl, i)
-                    If Not sQLstmt1.ToString = "" Then
+                    If Not sQLstmt1 = "" Then
                         Views1.SelectedItem = sQLstmt1
                     End If
 
@@ -610,9 +606,9 @@ Partial Public Class Form1
                 i = 0
                 ' The SP query text is still in sQLstmt1, which lets the loop start. The saved
                 ' entry at item 14 is read position by position until an empty string comes back.
-                While Not sQLstmt1.ToString = ""
+                While Not sQLstmt1 = ""
                     sQLstmt1 = ClsModle.getItem(curTbl, i)
-                    If Not sQLstmt1.ToString = "" Then
+                    If Not sQLstmt1 = "" Then
                         SP_s1.SelectedItem = sQLstmt1
                     End If
 
@@ -751,9 +747,9 @@ Partial Public Class Form1
                 tblCount2 = 0
                 ' The views query text is non-empty, which starts the loop. Positions of saved
                 ' item 12 are applied until getItem returns an empty string.
-                While Not sQLstmt2.ToString = ""
+                While Not sQLstmt2 = ""
                     sQLstmt2 = ClsModle.getItem(curTbl2, tblCount2)
-                    If Not sQLstmt2.ToString = "" Then
+                    If Not sQLstmt2 = "" Then
                         Views2.SelectedItem = sQLstmt2
                     End If
 
@@ -810,9 +806,9 @@ Partial Public Class Form1
                 tblCount2 = 0
                 ' The SP query text starts the loop. Positions of saved item 15 are selected until
                 ' an empty string ends it.
-                While Not sQLstmt2.ToString = ""
+                While Not sQLstmt2 = ""
                     sQLstmt2 = ClsModle.getItem(curTbl2, tblCount2)
-                    If Not sQLstmt2.ToString = "" Then
+                    If Not sQLstmt2 = "" Then
                         SP_s2.SelectedItem = sQLstmt2
                     End If
 

@@ -161,7 +161,7 @@ Module Functions
             Dim reader As SqlClient.SqlDataReader
             st1 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'TR' and name = @name order by colid"
             Cmd11.CommandText = (st1)
-            Cmd11.Parameters.AddWithValue("@name", Trig1Nam.ToString)
+            Cmd11.Parameters.AddWithValue("@name", Trig1Nam)
             reader = Cmd11.ExecuteReader(CommandBehavior.SequentialAccess)
             ' If the trigger is missing on either side, the function exits with its default 0 and
             ' adds nothing to the list, the same result as a matching pair.
@@ -186,7 +186,7 @@ Module Functions
             Cmd12 = hndl1.SqlConnection2.CreateCommand
             st2 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'TR' and name = @name order by colid"
             Cmd12.CommandText = (st2)
-            Cmd12.Parameters.AddWithValue("@name", Trig2Nam.ToString)
+            Cmd12.Parameters.AddWithValue("@name", Trig2Nam)
             reader = Cmd12.ExecuteReader(CommandBehavior.SequentialAccess)
             If reader.Read() Then
                 'read the text and the datetime of the triggers
@@ -204,7 +204,7 @@ Module Functions
 
             'compare the Two fields and output the results to the listbox
             If (String.Compare(st1, st2) = 0) Then
-                st1 = "The Triggers [" + Trig1Nam.ToString + "] and [" + Trig2Nam.ToString + "] are the same"
+                st1 = "The Triggers [" + Trig1Nam + "] and [" + Trig2Nam + "] are the same"
                 hndl1.Cmpr1.Items.Add(st1)
                 ' Matching text keeps the return value at 0 even when the dates differ; a date
                 ' difference only turns the list red, and only a text difference returns 1.
@@ -216,7 +216,7 @@ Module Functions
                     hndl1.Cmpr1.Items.Add("The Triggers dates are different")
                 End If
             Else
-                st1 = "The Triggers [" + Trig1Nam.ToString + "] and [" + Trig2Nam.ToString + "] are different"
+                st1 = "The Triggers [" + Trig1Nam + "] and [" + Trig2Nam + "] are different"
                 hndl1.Cmpr1.ForeColor = Color.Red
                 hndl1.Cmpr1.Items.Add(st1)
                 retval = 1
@@ -261,7 +261,7 @@ Module Functions
             Dim reader As SqlClient.SqlDataReader
             st1 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'V' and name = @name order by colid"
             Cmd11.CommandText = (st1)
-            Cmd11.Parameters.AddWithValue("@name", vw1Nam.ToString)
+            Cmd11.Parameters.AddWithValue("@name", vw1Nam)
             reader = Cmd11.ExecuteReader(CommandBehavior.SequentialAccess)
             ' A view missing on either side jumps to Bye and returns 0 with no message.
             If reader.Read() Then
@@ -282,7 +282,7 @@ Module Functions
             Cmd12 = hndl1.SqlConnection2.CreateCommand
             st2 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'V' and name = @name order by colid"
             Cmd12.CommandText = (st2)
-            Cmd12.Parameters.AddWithValue("@name", vw2Nam.ToString)
+            Cmd12.Parameters.AddWithValue("@name", vw2Nam)
             reader = Cmd12.ExecuteReader(CommandBehavior.SequentialAccess)
 
             If reader.Read() Then
@@ -355,7 +355,7 @@ Bye:    ViewCompare = retval
             Dim reader As SqlClient.SqlDataReader
             st1 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'P' and name = @name order by colid"
             Cmd11.CommandText = (st1)
-            Cmd11.Parameters.AddWithValue("@name", sp1nam.ToString)
+            Cmd11.Parameters.AddWithValue("@name", sp1nam)
             reader = Cmd11.ExecuteReader(CommandBehavior.SequentialAccess)
             If reader.Read() Then
                 st1 = reader.GetString(0)
@@ -367,7 +367,7 @@ Bye:    ViewCompare = retval
             Else
                 ' A missing procedure shows a message box and returns 0, so the string search
                 ' below is skipped.
-                st1 = "Did Not find Stored Procedure " + sp1nam.ToString + " in " + db1nam
+                st1 = "Did Not find Stored Procedure " + sp1nam + " in " + db1nam
                 MsgBox(st1)
                 reader.Close()
                 Exit Function
@@ -378,7 +378,7 @@ Bye:    ViewCompare = retval
             Cmd12 = hndl1.SqlConnection2.CreateCommand
             st2 = "Select text, crdate from sysobjects a join syscomments b on (a.id = b.id) where xtype = 'P' and name = @name order by colid"
             Cmd12.CommandText = (st2)
-            Cmd12.Parameters.AddWithValue("@name", sp2nam.ToString)
+            Cmd12.Parameters.AddWithValue("@name", sp2nam)
             reader = Cmd12.ExecuteReader(CommandBehavior.SequentialAccess)
 
             If reader.Read() Then
@@ -389,7 +389,7 @@ Bye:    ViewCompare = retval
                     st2 = st2 + reader.GetString(0)
                 End While
             Else
-                st2 = "Did Not find Stored Procedure " + sp2nam.ToString + " in " + db2nam
+                st2 = "Did Not find Stored Procedure " + sp2nam + " in " + db2nam
                 MsgBox(st2)
                 reader.Close()
                 Exit Function
@@ -620,7 +620,7 @@ DataComp:
                             Else
                                 stTmp = Row(i) & " <> Null"
                             End If
-                            If stTmp.ToString <> "" Then
+                            If stTmp <> "" Then
                                 hndl1.Cmpr1.Items.Add(stTmp)
                                 retval = 1
                             End If
@@ -673,7 +673,7 @@ DataComp:
                 If j < hndl1.DataSet11.Tables(db2nam).Columns.Count Then
                     Dcol2 = hndl1.DataSet11.Tables(db2nam).Columns(j)
                     If Not Dcol1.DataType Is Dcol2.DataType Then
-                        stTmp = "Column " + j.ToString + " DataTypes are different 1 = " + CType(Dcol1.DataType.ToString, String) + ", 2 = " + CType(Dcol2.DataType.ToString, String)
+                        stTmp = "Column " + j.ToString + " DataTypes are different 1 = " + Dcol1.DataType.ToString + ", 2 = " + Dcol2.DataType.ToString
                         hndl1.Cmpr1.ForeColor = Color.Red
                         hndl1.Cmpr1.Items.Add(stTmp)
                         retval = 1
