@@ -383,7 +383,7 @@ Partial Public Class Form1
     ''' Mirror of OpenConn1 for SqlConnection2. It writes the key under "Connection2" and clears the
     ''' side 2 table and database names.
     ''' </summary>
-    Public Shared Function OpenConn2(ByVal Conn2 As String) As Boolean
+    Public Shared Function OpenConn2(ByVal conn As String) As Boolean
         ' Discription This function Does a user check and opens the connection for compare part 2
 
         OpenConn2 = False
@@ -392,7 +392,7 @@ Partial Public Class Form1
             hndl1.SqlConnection2.Close()
         End If
         Try
-            hndl1.SqlConnection2.ConnectionString = Conn2
+            hndl1.SqlConnection2.ConnectionString = conn
             hndl1.SqlConnection2.Open()
             If Changed2 Then
                 hndl1.CreateKey(hndl1.Server2.Text, hndl1.User2.Text, hndl1.Integrated2.CheckState.ToString, "Connection2")
@@ -627,9 +627,9 @@ Partial Public Class Form1
     ''' information.
     ''' </summary>
     Private Sub Databases2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Databases2.SelectedIndexChanged
-        Dim mSelectCommand1 As SqlCommand
+        Dim mSelectCommand2 As SqlCommand
         Dim tblCount2 As Integer
-        Dim mSqlDataReader1 As SqlDataReader
+        Dim mSqlDataReader2 As SqlDataReader
         Dim sQLstmt2 As String
         Dim curTbl2 As String
 
@@ -665,28 +665,28 @@ Partial Public Class Form1
         sQLstmt2 = "Use [" & Replace(CStr(Databases2.SelectedItem), "]", "]]") & "]"
         ' Same bracket escaping and session switch as on side 1. All queries below run against
         ' Databases2's selection on SqlConnection2.
-        mSelectCommand1 = SqlConnection2.CreateCommand
-        mSelectCommand1.CommandText = sQLstmt2
-        mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
-        mSqlDataReader1.Read()
-        mSqlDataReader1.Close()
-        mSqlDataReader1 = Nothing
+        mSelectCommand2 = SqlConnection2.CreateCommand
+        mSelectCommand2.CommandText = sQLstmt2
+        mSqlDataReader2 = mSelectCommand2.ExecuteReader(CommandBehavior.SequentialAccess)
+        mSqlDataReader2.Read()
+        mSqlDataReader2.Close()
+        mSqlDataReader2 = Nothing
         If (MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumTables).Checked = True) Then
             sQLstmt2 = "Select name from sysobjects where xtype = 'U'"
-            mSelectCommand1.CommandText = sQLstmt2 'members
-            mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
+            mSelectCommand2.CommandText = sQLstmt2 'members
+            mSqlDataReader2 = mSelectCommand2.ExecuteReader(CommandBehavior.SequentialAccess)
             Tables2.Items.Clear()
             Tables2.BeginUpdate()
-            While mSqlDataReader1.Read()
-                curTbl2 = mSqlDataReader1.GetString(0)
+            While mSqlDataReader2.Read()
+                curTbl2 = mSqlDataReader2.GetString(0)
                 Tables2.Items.Add(curTbl2)
                 tblCount2 = tblCount2 + 1
             End While
             Tables2.EndUpdate()
             Tables2.BackColor = SystemColors.Window
             numTbl2 = tblCount2
-            mSqlDataReader1.Close()
-            mSqlDataReader1 = Nothing
+            mSqlDataReader2.Close()
+            mSqlDataReader2 = Nothing
 
             If saver.Count > 9 Then
                 curTbl2 = saver.Item(9)
@@ -700,21 +700,21 @@ Partial Public Class Form1
         ' get RI's
         If (MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumRI).Checked = True) Then
             sQLstmt2 = "Select name from sysobjects where xtype in ('PK','UQ','F','IF','FK','C') order by xtype, name"
-            mSelectCommand1.CommandText = sQLstmt2 'members
-            mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
+            mSelectCommand2.CommandText = sQLstmt2 'members
+            mSqlDataReader2 = mSelectCommand2.ExecuteReader(CommandBehavior.SequentialAccess)
             tblCount2 = 0
             RI_s2.Items.Clear()
             RI_s2.BeginUpdate()
-            While mSqlDataReader1.Read()
-                curTbl2 = mSqlDataReader1.GetString(0)
+            While mSqlDataReader2.Read()
+                curTbl2 = mSqlDataReader2.GetString(0)
                 RI_s2.Items.Add(curTbl2)
                 tblCount2 = tblCount2 + 1
             End While
             RI_s2.EndUpdate()
             RI_s2.BackColor = SystemColors.Window
             numRI2 = tblCount2
-            mSqlDataReader1.Close()
-            mSqlDataReader1 = Nothing
+            mSqlDataReader2.Close()
+            mSqlDataReader2 = Nothing
             Label24.Show()
 
         Else
@@ -725,21 +725,21 @@ Partial Public Class Form1
         ' get Views's
         If (MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumViews).Checked = True) Then
             sQLstmt2 = "Select name from sysobjects where xtype = 'V' order by name"
-            mSelectCommand1.CommandText = sQLstmt2 'members
-            mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
+            mSelectCommand2.CommandText = sQLstmt2 'members
+            mSqlDataReader2 = mSelectCommand2.ExecuteReader(CommandBehavior.SequentialAccess)
             tblCount2 = 0
             Views2.Items.Clear()
             Views2.BeginUpdate()
-            While mSqlDataReader1.Read()
-                curTbl2 = mSqlDataReader1.GetString(0)
+            While mSqlDataReader2.Read()
+                curTbl2 = mSqlDataReader2.GetString(0)
                 Views2.Items.Add(curTbl2)
                 tblCount2 = tblCount2 + 1
             End While
             Views2.EndUpdate()
             Views2.BackColor = SystemColors.Window
             numView2 = tblCount2
-            mSqlDataReader1.Close()
-            mSqlDataReader1 = Nothing
+            mSqlDataReader2.Close()
+            mSqlDataReader2 = Nothing
             Label22.Show()
 
             If saver.Count > 12 Then
@@ -764,21 +764,21 @@ Partial Public Class Form1
         ' get Functions's
         If (MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumTrig).Checked = True) Then
             sQLstmt2 = "Select name from sysobjects where xtype in ('TR','TF','FN') order by xtype, name"
-            mSelectCommand1.CommandText = sQLstmt2 'members
-            mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
+            mSelectCommand2.CommandText = sQLstmt2 'members
+            mSqlDataReader2 = mSelectCommand2.ExecuteReader(CommandBehavior.SequentialAccess)
             tblCount2 = 0
             Funct2.Items.Clear()
             Funct2.BeginUpdate()
-            While mSqlDataReader1.Read()
-                curTbl2 = mSqlDataReader1.GetString(0)
+            While mSqlDataReader2.Read()
+                curTbl2 = mSqlDataReader2.GetString(0)
                 Funct2.Items.Add(curTbl2)
                 tblCount2 = tblCount2 + 1
             End While
             Funct2.EndUpdate()
             Funct2.BackColor = SystemColors.Window
             numFu2 = tblCount2
-            mSqlDataReader1.Close()
-            mSqlDataReader1 = Nothing
+            mSqlDataReader2.Close()
+            mSqlDataReader2 = Nothing
         Else
             Funct2.BackColor = SystemColors.InactiveCaptionText
 
@@ -786,21 +786,21 @@ Partial Public Class Form1
         ' get SP's
         If (MainMenu1.MenuItems.Item(MnuItems.mnuCmpr).MenuItems.Item(CompareItems.enumSP).Checked = True) Then
             sQLstmt2 = "Select name from sysobjects where xtype = 'P' order by name"
-            mSelectCommand1.CommandText = sQLstmt2 'members
-            mSqlDataReader1 = mSelectCommand1.ExecuteReader(CommandBehavior.SequentialAccess)
+            mSelectCommand2.CommandText = sQLstmt2 'members
+            mSqlDataReader2 = mSelectCommand2.ExecuteReader(CommandBehavior.SequentialAccess)
             tblCount2 = 0
             SP_s2.Items.Clear()
             SP_s2.BeginUpdate()
-            While mSqlDataReader1.Read()
-                curTbl2 = mSqlDataReader1.GetString(0)
+            While mSqlDataReader2.Read()
+                curTbl2 = mSqlDataReader2.GetString(0)
                 SP_s2.Items.Add(curTbl2)
                 tblCount2 = tblCount2 + 1
             End While
             SP_s2.EndUpdate()
             SP_s2.BackColor = SystemColors.Window
             numSP2 = tblCount2
-            mSqlDataReader1.Close()
-            mSqlDataReader1 = Nothing
+            mSqlDataReader2.Close()
+            mSqlDataReader2 = Nothing
             If saver.Count > 15 Then
                 curTbl2 = saver.Item(15)
                 tblCount2 = 0

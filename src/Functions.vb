@@ -435,11 +435,11 @@ Bye:    ViewCompare = retval
         SPCompare = retval
     End Function
     ''' <summary>
-    ''' db1nam and db2nam name the tables read, one on each connection. Rows and columns are paired
-    ''' by position; without an ORDER BY, SQL Server does not guarantee row order, so equal tables
-    ''' can still report differences.
+    ''' tbl1Nam and tbl2Nam name the tables read, one on each connection. Rows and columns are
+    ''' paired by position; without an ORDER BY, SQL Server does not guarantee row order, so equal
+    ''' tables can still report differences.
     ''' </summary>
-    Function mDataCompare(ByVal db1nam As String, ByVal db2nam As String) As Integer
+    Function mDataCompare(ByVal tbl1Nam As String, ByVal tbl2Nam As String) As Integer
 
         Dim retval As Integer = 0
         Dim fldCt1 As Integer ' number of fields in the DataReader
@@ -460,7 +460,7 @@ Bye:    ViewCompare = retval
         Cmd11 = hndl1.SqlConnection1.CreateCommand
         ' Doubling ] keeps a name valid inside brackets, e.g. table a]b becomes [a]]b]. This first
         ' Select * only supplies the column names and types for the real select list.
-        st1 = "Select * from [" + db1nam.Replace("]", "]]") + "]"
+        st1 = "Select * from [" + tbl1Nam.Replace("]", "]]") + "]"
         Cmd11.CommandText = (st1)
         reader1 = Cmd11.ExecuteReader(CommandBehavior.SequentialAccess)
         fldCt1 = reader1.FieldCount
@@ -480,7 +480,7 @@ Bye:    ViewCompare = retval
         Next
         ' last comma must be removed
         st1 = st1.Remove(st1.LastIndexOfAny(",".ToCharArray), 1)
-        st1 = st1 + " from [" + db1nam.Replace("]", "]]") + "]"
+        st1 = st1 + " from [" + tbl1Nam.Replace("]", "]]") + "]"
         reader1.Close()
         reader1 = Nothing
         Cmd11.CommandText = (st1)
@@ -488,7 +488,7 @@ Bye:    ViewCompare = retval
         fldCt1 = reader1.FieldCount
 
         Cmd22 = hndl1.SqlConnection2.CreateCommand
-        st2 = "Select * from [" + db2nam.Replace("]", "]]") + "]"
+        st2 = "Select * from [" + tbl2Nam.Replace("]", "]]") + "]"
         Cmd22.CommandText = (st2)
         reader2 = Cmd22.ExecuteReader(CommandBehavior.SequentialAccess)
         fldCt2 = reader2.FieldCount
@@ -504,7 +504,7 @@ Bye:    ViewCompare = retval
         Next
         ' last comma must be removed
         st2 = st2.Remove(st2.LastIndexOfAny(",".ToCharArray), 1)
-        st2 = st2 + " from [" + db2nam.Replace("]", "]]") + "]"
+        st2 = st2 + " from [" + tbl2Nam.Replace("]", "]]") + "]"
         reader2.Close()
         reader2 = Nothing
         Cmd22.CommandText = (st2)
@@ -569,10 +569,10 @@ DataComp:
     End Function
 
     ''' <summary>
-    ''' Compares two tables already loaded into DataSet11 under the names db1nam and db2nam, when
-    ''' compare item 6 is checked. Returns 1 if any value differs, else 0.
+    ''' Compares two tables already loaded into DataSet11 under the names tbl1Nam and tbl2Nam, when
+    ''' the Data compare item is checked. Returns 1 if any value differs, else 0.
     ''' </summary>
-    Function DataCompare(ByVal db1nam As String, ByVal db2nam As String) As Integer
+    Function DataCompare(ByVal tbl1Nam As String, ByVal tbl2Nam As String) As Integer
         Dim Dcol1 As DataColumn
         Dim Dcol2 As DataColumn
         Dim maxCol As Integer
@@ -588,8 +588,8 @@ DataComp:
         If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(Form1.CompareItems.enumData).Checked Then
             'use the smaller column count
             imgErr = False
-            maxCol = hndl1.DataSet11.Tables(db2nam).Columns.Count
-            If hndl1.DataSet11.Tables(db1nam).Columns.Count < maxCol Then maxCol = hndl1.DataSet11.Tables(db1nam).Columns.Count
+            maxCol = hndl1.DataSet11.Tables(tbl2Nam).Columns.Count
+            If hndl1.DataSet11.Tables(tbl1Nam).Columns.Count < maxCol Then maxCol = hndl1.DataSet11.Tables(tbl1Nam).Columns.Count
             ' maxCol is the last column index both tables share, e.g. 5 and 7 columns give maxCol
             ' = 4, so columns 0 to 4 are compared.
             maxCol -= 1
@@ -600,14 +600,14 @@ DataComp:
             hndl1.Cmpr1.ForeColor = Color.Red
             ' Rows are paired by index; rows of the first table past the end of the second are
             ' skipped, and extra rows in the second table are ignored.
-            For Each Row In hndl1.DataSet11.Tables(db1nam).Rows
+            For Each Row In hndl1.DataSet11.Tables(tbl1Nam).Rows
                 'only rows that exist in both tables are compared
-                If j < hndl1.DataSet11.Tables(db2nam).Rows.Count Then
-                    Row2 = hndl1.DataSet11.Tables(db2nam).Rows(j)
+                If j < hndl1.DataSet11.Tables(tbl2Nam).Rows.Count Then
+                    Row2 = hndl1.DataSet11.Tables(tbl2Nam).Rows(j)
                     For i = 0 To maxCol
                         'we are looking for nulls or dbnulls here
-                        Dcol1 = hndl1.DataSet11.Tables(db1nam).Columns(i)
-                        Dcol2 = hndl1.DataSet11.Tables(db2nam).Columns(i)
+                        Dcol1 = hndl1.DataSet11.Tables(tbl1Nam).Columns(i)
+                        Dcol2 = hndl1.DataSet11.Tables(tbl2Nam).Columns(i)
                         ' And binds tighter than Or, so this is true when either value is null;
                         ' two nulls produce no message. The null test runs before the binary test,
                         ' so nulls in binary columns are still reported.
@@ -642,11 +642,11 @@ DataComp:
             Next
             If retval = 1 Then
                 ' tell user data is different
-                msg = "The tables [" + db1nam + "] and [" + db2nam + "] are the different"
+                msg = "The tables [" + tbl1Nam + "] and [" + tbl2Nam + "] are the different"
                 hndl1.Cmpr1.ForeColor = Color.Red
                 hndl1.Cmpr1.Items.Add(msg)
             Else
-                msg = "The tables [" + db1nam + "] and [" + db2nam + "] are the same"
+                msg = "The tables [" + tbl1Nam + "] and [" + tbl2Nam + "] are the same"
                 hndl1.Cmpr1.ForeColor = Color.Black
                 hndl1.Cmpr1.Items.Add(msg)
             End If
@@ -656,7 +656,7 @@ DataComp:
         DataCompare = retval
     End Function
 
-    Function ColDataTypes(ByVal db1nam As String, ByVal db2nam As String) As Integer
+    Function ColDataTypes(ByVal tbl1Nam As String, ByVal tbl2Nam As String) As Integer
         Dim Dcol1 As DataColumn
         Dim Dcol2 As DataColumn
         Dim j As Integer
@@ -669,9 +669,9 @@ DataComp:
             ' Column types are compared by position; columns beyond the second table's count are
             ' skipped and extra columns there are ignored. Is compares Type objects, which are
             ' unique per type. Column numbers in the message start at 0.
-            For Each Dcol1 In hndl1.DataSet11.Tables(db1nam).Columns
-                If j < hndl1.DataSet11.Tables(db2nam).Columns.Count Then
-                    Dcol2 = hndl1.DataSet11.Tables(db2nam).Columns(j)
+            For Each Dcol1 In hndl1.DataSet11.Tables(tbl1Nam).Columns
+                If j < hndl1.DataSet11.Tables(tbl2Nam).Columns.Count Then
+                    Dcol2 = hndl1.DataSet11.Tables(tbl2Nam).Columns(j)
                     If Not Dcol1.DataType Is Dcol2.DataType Then
                         stTmp = "Column " + j.ToString + " DataTypes are different 1 = " + Dcol1.DataType.ToString + ", 2 = " + Dcol2.DataType.ToString
                         hndl1.Cmpr1.ForeColor = Color.Red
@@ -686,12 +686,12 @@ DataComp:
         ColDataTypes = retval
     End Function
 
-    Function RowOK(ByVal db1nam As String, ByVal db2nam As String) As Integer
+    Function RowOK(ByVal tbl1Nam As String, ByVal tbl2Nam As String) As Integer
         Dim retval As Integer = 0
 
         If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(Form1.CompareItems.enumRows).Checked Then
             ' check if the associated rows are identical or not
-            If hndl1.DataSet11.Tables(db1nam).Rows.Count <> hndl1.DataSet11.Tables(db2nam).Rows.Count Then
+            If hndl1.DataSet11.Tables(tbl1Nam).Rows.Count <> hndl1.DataSet11.Tables(tbl2Nam).Rows.Count Then
                 hndl1.Cmpr1.ForeColor = Color.Red
                 hndl1.Cmpr1.Items.Add("The number of Rows are different")
                 retval = 1
@@ -700,11 +700,11 @@ DataComp:
         RowOK = retval
     End Function
 
-    Function ColOK(ByVal db1nam As String, ByVal db2nam As String) As Integer
+    Function ColOK(ByVal tbl1Nam As String, ByVal tbl2Nam As String) As Integer
         Dim retval As Integer = 0
         If hndl1.MainMenu1.MenuItems(MnuItems.mnuCmpr).MenuItems(Form1.CompareItems.enumCols).Checked Then
             'Second check if the associated columns are equal or not
-            If hndl1.DataSet11.Tables(db1nam).Columns.Count <> hndl1.DataSet11.Tables(db2nam).Columns.Count Then
+            If hndl1.DataSet11.Tables(tbl1Nam).Columns.Count <> hndl1.DataSet11.Tables(tbl2Nam).Columns.Count Then
                 hndl1.Cmpr1.ForeColor = Color.Red
                 hndl1.Cmpr1.Items.Add("The number of Columns are different")
                 retval = 1
